@@ -23,7 +23,7 @@ Public Class MAIN
     Private bol句読点 As Boolean = True
     Private bol発音 As Boolean
     Private bol変換 As Boolean
-    Private objCTR As Control
+    Private objCTR As System.Windows.Forms.Control
     Private colWRD As ArrayList                                             ' 「また」などを分かち書きするための配列用 
 
     Private colBEF As ArrayList
@@ -142,8 +142,8 @@ Public Class MAIN
 #End Region
 #Region "  公開フィールド  "
     '抑揚に使用するコントロール
-    Public WriteOnly Property CTRL() As Control
-        Set(ByVal Value As Control)
+    Public WriteOnly Property CTRL() As System.Windows.Forms.Control
+        Set(ByVal Value As System.Windows.Forms.Control)
             objCTR = Value
         End Set
     End Property
@@ -426,7 +426,7 @@ Public Class MAIN
         For lngIDX = 0 To objSEP.単語数 - 1
             If objWAV.VOICE = enmLIB.SAPI Or objWAV.VOICE = enmLIB.SPC Then
                 '英語読み上げ設定
-                strBUF += objSEP.Item(lngIDX)
+                strBUF += objSEP.単語(lngIDX)
             Else
                 'True:変化あり False:変化なし
                 objINT.アクセント(lngIDX)
@@ -438,7 +438,7 @@ Public Class MAIN
                     End If
                 End If
                 bolFLG = objINT.Change
-                strBUF += objSEP.Item(lngIDX)
+                strBUF += objSEP.単語(lngIDX)
 
                 Select Case True
                     ' This case must come first. The later cases read 種類(lngIDX + 1), which does

@@ -414,7 +414,7 @@ Public Class frm設定
         End If
     End Sub
 
-    Private Function GetCTRLX(ByVal strCHK As String, ByVal strNAM As String) As Control
+    Private Function GetCTRLX(ByVal strCHK As String, ByVal strNAM As String) As System.Windows.Forms.Control
         Return GetCTRL(strCHK, Val(Mid(strNAM, Len(strNAM) - 1)), Me)
     End Function
 
