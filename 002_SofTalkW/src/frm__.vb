@@ -172,9 +172,11 @@ Public Class frm設定
     End Sub
 
     Private Sub btn変更_Click(sender As System.Object, e As System.EventArgs) Handles btn変更.Click
-        If 入力確認(lst単語.SelectedIndex, False) = False Then Exit Sub
-        読み追加(lst単語.SelectedIndex)
-        読み削除(lst単語.SelectedIndex)
+        Dim I As Integer = lst単語.SelectedIndex
+        If 入力確認(I, False) = False Then Exit Sub
+        ' The new entry goes in above the old one, which is then at I + 1.
+        読み追加(I)
+        読み削除(I + 1)
     End Sub
 
     Private Sub btn削除_Click(sender As System.Object, e As System.EventArgs) Handles btn削除.Click
@@ -189,9 +191,10 @@ Public Class frm設定
     End Sub
 
     Private Sub btn変更2_Click(sender As System.Object, e As System.EventArgs) Handles btn変更2.Click
-        If lst正規.SelectedIndex < 0 Then Exit Sub
-        正規追加(lst正規.SelectedIndex)
-        正規削除(lst正規.SelectedIndex)
+        Dim I As Integer = lst正規.SelectedIndex
+        If I < 0 Then Exit Sub
+        正規追加(I)
+        正規削除(I + 1)
     End Sub
 
     Private Sub btn削除2_Click(sender As System.Object, e As System.EventArgs) Handles btn削除2.Click
