@@ -122,11 +122,16 @@ Public Class ProgramTests
         Assert.Equal(strKANA, strRET)
     End Sub
 
-    <Fact>
-    Public Sub 録音は録音先に自動の名前でWAVEを書く()
+    <Theory>
+    <InlineData(2, 0, False, 8000)>
+    <InlineData(20, 7, True, 11025)>
+    Public Sub 録音は録音先に自動の名前で選んだ音質のWAVEを書く(ByVal intROW As Integer, ByVal int音質 As Integer, ByVal bolPAS As Boolean, ByVal intHZ As Integer)
         Dim strREC = Path.Combine(Path.GetTempPath(), "softalk-rec-" & Environment.TickCount)
         Directory.CreateDirectory(strREC)
         objFIX.UI(Function(frmMAI, frm)
+                      frm.CNT.ROWINDEX = intROW
+                      frm.CNT.CMBBox.SelectedIndex = int音質
+                      frm.chkPAS.Checked = bolPAS
                       frm.lblWFLE01.Text = strREC
                       frm.chk録音名.Checked = True
                       frm.chk録音再生.Checked = True
@@ -134,11 +139,15 @@ Public Class ProgramTests
                       frmMAI.chk録音.Checked = True
                       frm.chk録音名.Checked = False
                       frm.chk録音再生.Checked = False
+                      frm.chkPAS.Checked = False
+                      frm.CNT.CMBBox.SelectedIndex = 0
+                      frm.CNT.ROWINDEX = 2
                       Return True
                   End Function)
         Dim bytWAV = File.ReadAllBytes(Directory.GetFiles(strREC, "*_あいう.wav").Single())
         Assert.Equal("RIFF", Encoding.ASCII.GetString(bytWAV, 0, 4))
-        Assert.True(bytWAV.Length > 8000)
+        Assert.Equal(intHZ, BitConverter.ToInt32(bytWAV, 24))
+        Assert.True(bytWAV.Length > intHZ / 2)
         Assert.Equal(bytWAV.Length - 44, BitConverter.ToInt32(bytWAV, 40))
     End Sub
 
