@@ -11,6 +11,8 @@ Public Class MAIN
     Private Const str確認4 As String = ","
     '濁点、半濁点付加
     Private Const str置換 As String = "あいうえおやゆよわ"
+    '自動で句読点を付ける文字数
+    Private Const lng長文 As Long = 40
 #End Region
 #Region "  変数  "
     '音素認識
@@ -408,6 +410,65 @@ Public Class MAIN
         Return objWAV.VOICE = enmLIB.SAPI Or objWAV.VOICE = enmLIB.SPC
     End Function
 
+
+    '文章を読みに変換
+    Private Function 変換(ByVal strWRD As String) As String
+        Dim objSEP As New clsSTKSEP
+        Dim lngIDX As Long
+        Dim lng文字 As Long = 0
+        Dim strBUF As String = ""
+
+        objSEP.TTS = TTS確認()
+        objSEP.単語分割(strWRD)
+        ' 種類は範囲外の番号に記号を返すので、前後に単語がない時は記号になる
+        For lngIDX = 0 To objSEP.単語数 - 1
+            strBUF = objSEP(lngIDX)
+            colBEF.Add(strBUF)
+            Select Case objSEP.種類(lngIDX)
+                Case clsSTKSEP.enm種類.漢字
+                    objREV.元字 = strBUF
+                    If objSEP.種類(lngIDX + 1) = clsSTKSEP.enm種類.平仮名 Then
+                        objREV.仮名 = objSEP(lngIDX + 1)
+                    Else
+                        objREV.仮名 = ""
+                    End If
+                    objREV.直前 = objSEP(lngIDX - 1)
+                    objREV(clsSTKREV.enm世代.前) = objSEP.種類(lngIDX - 1)
+                    objREV(clsSTKREV.enm世代.現) = objSEP.種類(lngIDX)
+                    objREV(clsSTKREV.enm世代.次) = objSEP.種類(lngIDX + 1)
+                    If objSEP.種類(lngIDX - 1) = clsSTKSEP.enm種類.漢字 Then
+                        objREV.品詞 = objSEP.品詞(lngIDX - 1)
+                    Else
+                        objREV.品詞 = -1
+                    End If
+                    objREV.RevConv()
+                    strBUF = objREV.読み
+                    'アクセント用
+                    objSEP.発音(lngIDX) = objREV.発音
+                    objSEP.品詞(lngIDX) = objREV.品詞
+                Case clsSTKSEP.enm種類.数字
+                    strBUF = objNUM.NumConv(strBUF)
+                Case clsSTKSEP.enm種類.英字
+                    '英語の声はそのまま読む
+                    If Not 英語読み確認() Then strBUF = objENG.EnjConv(strBUF)
+            End Select
+            colAFT.Add(strBUF)
+            '長文に句読点追加 平仮名(送り仮名、助詞)と句読点の前には付けない
+            lng文字 += Len(strBUF)
+            If objSEP.種類(lngIDX) = clsSTKSEP.enm種類.句読点 Then lng文字 = 0
+            If bol句読点 And lng文字 > lng長文 And lngIDX < objSEP.単語数 - 1 Then
+                Select Case objSEP.種類(lngIDX + 1)
+                    Case clsSTKSEP.enm種類.平仮名, clsSTKSEP.enm種類.句読点
+                    Case Else
+                        strBUF += "、"
+                        lng文字 = 0
+                End Select
+            End If
+            objSEP(lngIDX) = strBUF
+        Next
+        変換 = 平仮名置換(文章結合(objSEP))
+        If 英語読み確認() Then 変換 = objJ2E.J2EConv(変換)
+    End Function
 
     ''' <summary>
     ''' 文章のそれぞれの単語にアクセント情報を付加して再構成する
