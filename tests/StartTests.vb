@@ -21,7 +21,7 @@ Public Class StartTests
         Dim objSJIS = Encoding.GetEncoding("Shift_JIS")
         File.WriteAllText(strINI, "SofTalkW" & vbTab & "8" & vbCrLf & "chkFILE" & vbTab & "True" & vbCrLf, objSJIS)
         File.Delete(Path.Combine(strDIR, "voices.xml"))
-        起動("", "/s:150 /z:voices.xml/w:あいう" & vbLf)
+        起動("", "/x:1/s:150 /z:voices.xml/w:あいう" & vbLf)
         Assert.Contains("lblW読速度" & vbTab & "150" & vbCrLf, File.ReadAllText(strINI, objSJIS))
         Assert.Contains("<library opt=""/T:7"" name=""AquesTalk"">" & vbCrLf & "<voice opt=""/U:0"">女性１</voice>", File.ReadAllText(Path.Combine(strDIR, "voices.xml"), objSJIS))
         起動("/close", "")

@@ -500,8 +500,8 @@ Public Class frmメイン
             End If
         End If
         If flgACTIVE Then
-            WindowState = FormWindowState.Minimized
             ShowInTaskbar = False   'タスクバーから消す
+            WindowState = FormWindowState.Minimized
             Me.Hide()
         End If
 
