@@ -70,8 +70,8 @@ Public Class VellavexTests
         objLIB.VOICE_INDEX = 0
         objLIB.CONV = True
         objLIB.INT = True
-        Assert.Equal(0L, objLIB.Speech("今日は1,000人です"))
-        Assert.Equal("kyo u ha se n ni n de su . ", objLIB.Hiragana)
+        Assert.Equal(0L, objLIB.Speech("今日はbookと1,000人です"))
+        Assert.Equal("kyo u ha book to se n ni n de su . ", objLIB.Hiragana)
     End Sub
 
     <Fact>

@@ -464,10 +464,13 @@ Public Class MAIN
                         lng文字 = 0
                 End Select
             End If
+            '英語の声：英字はそのまま、他の単語はローマ字にする
+            If 英語読み確認() Then
+                If objSEP.種類(lngIDX) = clsSTKSEP.enm種類.英字 Then strBUF += " " Else strBUF = objJ2E.J2EConv(平仮名置換(strBUF))
+            End If
             objSEP(lngIDX) = strBUF
         Next
         変換 = 平仮名置換(文章結合(objSEP))
-        If 英語読み確認() Then 変換 = objJ2E.J2EConv(変換)
     End Function
 
     ''' <summary>
