@@ -18,7 +18,7 @@ Public Class MainFormFixture
 
     Public Sub New()
         Dim evtRDY As New ManualResetEvent(False)
-        File.WriteAllText(Path.Combine(strDIR, "SofTalkW.ini"), "SofTalkW" & vbTab & "8" & vbCrLf & "lblW画面X" & vbTab & "500" & vbCrLf & "lblW行" & vbTab & "2" & vbCrLf, Encoding.GetEncoding("Shift_JIS"))
+        File.WriteAllText(Path.Combine(strDIR, "SofTalkW.ini"), "SofTalkW" & vbTab & "8" & vbCrLf & "lblW画面X" & vbTab & "500" & vbCrLf & "lblW行" & vbTab & "2" & vbCrLf & "dgv声" & vbTab & "10" & vbTab & "3" & vbTab & "True" & vbCrLf & "dgv声" & vbTab & "10" & vbTab & "4" & vbTab & "False" & vbCrLf, Encoding.GetEncoding("Shift_JIS"))
         thrUI = New Thread(Sub()
                                Console.SetIn(New StringReader(""))
                                frmMAI = Global.SofTalkW.My.MyProject.Forms.frmメイン
@@ -65,6 +65,7 @@ Public Class ProgramTests
                       Assert.Equal(24, colROW.Count)
                       Assert.Equal(colROW.Count, frmMAI.tsm声.DropDownItems.Count)
                       Assert.Equal(2, frm.CNT.ROWINDEX)
+                      Assert.Equal(New Object() {True, False}, {colROW(10).Cells(3).FormattedValue, colROW(10).Cells(4).FormattedValue})
                       For i As Integer = 0 To colROW.Count - 1
                           Dim tsm = CType(frmMAI.tsm声.DropDownItems(i), ToolStripMenuItem)
                           Assert.Equal(i = 2, tsm.Checked)

@@ -91,7 +91,12 @@ Public Class clsSETTING
                                 End If
 
                                 If bolCHK Then
-                                    objDGV.Rows(CInt(strCTRL(0))).Cells(CInt(strCTRL(1))).Value = strCTRL(2)
+                                    ' チェックボックスの列は Boolean で持つ（文字列では未チェックと表示される）
+                                    If TypeOf objDGV.Columns(CInt(strCTRL(1))) Is System.Windows.Forms.DataGridViewCheckBoxColumn Then
+                                        objDGV.Rows(CInt(strCTRL(0))).Cells(CInt(strCTRL(1))).Value = CBool(strCTRL(2))
+                                    Else
+                                        objDGV.Rows(CInt(strCTRL(0))).Cells(CInt(strCTRL(1))).Value = strCTRL(2)
+                                    End If
                                 End If                                
                             End If
                     End Select
