@@ -30,3 +30,29 @@ Public Class StartTests
         Assert.Contains("chkFILE" & vbTab & "True" & vbCrLf, strSET)
     End Sub
 End Class
+
+''' <summary>The main form started hidden (/x:1) in this process, with no fixture open.</summary>
+Public Class HiddenStartTests
+    <Fact>
+    Public Sub 非表示で起動しても声メニューは声ごとに一つ()
+        Dim strDIR = Path.GetDirectoryName(GetType(frmメイン).Assembly.Location)
+        File.WriteAllText(Path.Combine(strDIR, "SofTalkW.ini"), "SofTalkW" & vbTab & "8" & vbCrLf & "chkFILE" & vbTab & "True" & vbCrLf, Encoding.GetEncoding("Shift_JIS"))
+        Dim intMENU = -1, intROW = -2
+        Dim thrUI As New Threading.Thread(Sub()
+                                              Dim frmMAI = Global.SofTalkW.My.MyProject.Forms.frmメイン
+                                              frmMAI.CMD = "/x:1"
+                                              AddHandler frmMAI.Shown, Sub()
+                                                                           Dim frm = Global.SofTalkW.My.MyProject.Forms.frm設定
+                                                                           intMENU = frmMAI.tsm声.DropDownItems.Count
+                                                                           intROW = frm.objCNT.DGridView.Rows.Count
+                                                                           frm.WRITE = False
+                                                                           frmMAI.Close()
+                                                                       End Sub
+                                              Application.Run(frmMAI)
+                                          End Sub)
+        thrUI.SetApartmentState(Threading.ApartmentState.STA)
+        thrUI.Start()
+        Assert.True(thrUI.Join(120000), "the main form did not close")
+        Assert.Equal(intROW, intMENU)
+    End Sub
+End Class

@@ -440,6 +440,9 @@ Public Class frmメイン
         Dim lngPOS As Integer
         Dim strCMD As String = "", strCOMMENT As String = ""
 
+        'ハンドル再作成でMonoがLoadを再び呼ぶので、二度目は抜ける
+        If objCMD IsNot Nothing Then Exit Sub
+
         'クラス生成
         objCMD = New clsCOMMAND
         tolTIP = New ToolTip
