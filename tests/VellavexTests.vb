@@ -65,6 +65,40 @@ Public Class VellavexTests
     End Sub
 
     <Fact>
+    Public Sub 繰り返し記号は前の字になって語につながる()
+        Assert.Equal("いすず。", 読み("いすゞ"))
+        Assert.Equal("いすず|。", String.Join("|", objLIB.Before.ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub 録音は最後の句の速さで保存し保存の後も遅い句を読める()
+        Dim strWAV = IO.Path.GetTempFileName()
+        objLIB.RECORD = True
+        objLIB.PATH = strWAV
+        objLIB.SPEED = 25
+        読み("あ")
+        objLIB.SPEED = 100
+        読み("い")
+        objLIB.SAVE()
+        Assert.Equal(8000, BitConverter.ToInt32(IO.File.ReadAllBytes(strWAV), 24))
+        objLIB.SPEED = 25
+        Assert.Equal("う。", 読み("う"))
+    End Sub
+
+    <Fact>
+    Public Sub SAPIの録音は再生デバイスを選んでもファイルに書く()
+        Dim strWAV = IO.Path.GetTempFileName()
+        objLIB.VOICE = enmLIB.SAPI
+        objLIB.VOICE_INDEX = 0
+        objLIB.DEVICE = "SAPI Stand-in Audio Output"
+        objLIB.RECORD = True
+        objLIB.PATH = strWAV
+        Assert.Equal(0L, objLIB.Speech("あいう"))
+        objLIB.SAVE()
+        Assert.True(New IO.FileInfo(strWAV).Length > 1000)
+    End Sub
+
+    <Fact>
     Public Sub 英語の声には仮名をローマ字で渡す()
         objLIB.VOICE = enmLIB.SAPI
         objLIB.VOICE_INDEX = 0

@@ -172,6 +172,7 @@ Module mod標準
             strFST.Close()
             Return True
         Catch ex As Exception
+            If Not strFST Is Nothing Then strFST.Close()
             Return False
         End Try
     End Function
@@ -193,6 +194,8 @@ Module mod標準
             strFST.Close()
             Return True
         Catch ex As Exception
+            ' Close may fail again on what is left unwritten, but it releases the file.
+            Try : strFST.Close() : Catch : End Try
             Return False
         End Try
     End Function

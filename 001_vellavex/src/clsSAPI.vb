@@ -128,7 +128,9 @@ Class clsSAPI
         ' Maps speed onto the voice rate of -10 to 10, e.g. 100 gives 0, 200 gives 10, 0 gives
         ' -10; Int floors, so 5 gives -9.5, then -10.
         objVIC.Rate = Int(shtSPD / 10 - 10)
-        If colDEV.Contains(strDEV) Then
+        ' While SAVE writes to its file stream, the device is left alone: setting AudioOutput
+        ' would send the speech back to the device.
+        If colDEV.Contains(strDEV) And objREC Is Nothing Then
             Try
                 ' This index matches GetAudioOutputs because colDEV was filled in the same order;
                 ' if the name is not found, the current output stays.
@@ -234,10 +236,12 @@ Class clsSAPI
         If objVIC Is Nothing Then
             Exit Sub
         End If
-        ' Resume first so a paused voice is not left paused, then skip everything still queued.
+        ' Resume first so a paused voice is not left paused, then skip the rest of the phrase and
+        ' purge the phrases queued behind it.
         RESTART()
         Try
             objVIC.Skip("Sentence", 9999)
+            objVIC.Speak("", SapiF.SVSFlagsAsync Or SapiF.SVSFPurgeBeforeSpeak)
         Catch ex As Exception
         End Try
         bolPAU = False

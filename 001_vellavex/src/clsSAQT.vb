@@ -606,9 +606,10 @@ Friend Class clsSAQT
         Dim bytBYT As Byte()
         Dim longDAT As Long = 0
         Dim POS_NEW As Integer
-        ' Only speeds below MIN_SPEED change anything. SYNTHE clamps synthesis to MIN_SPEED, so
-        ' slower speech comes from lowering the header's sample rate instead.
-        If (shtSPD >= enmWAV.MIN_SPEED) Then Exit Sub
+        ' Only speeds below MIN_SPEED change the rate. SYNTHE clamps synthesis to MIN_SPEED, so
+        ' slower speech comes from lowering the header's sample rate instead; other speeds give
+        ' the recording header back the phrase's own rate.
+        If (shtSPD >= enmWAV.MIN_SPEED) Then Array.Copy(bytWAV, enmWAV.SMP_POS, typAQT.bytREC, enmWAV.SMP_POS, 8) : Exit Sub
         POS_NEW = 0
 
         longDAT = BitConverter.ToInt32(bytWAV, enmWAV.SMP_POS)
@@ -1061,7 +1062,7 @@ Friend Class clsSAQT
         If strPTH = "" Then Exit Sub
 
         ' Saving ends the recording and drops its buffer, so a new recording needs RECORD = True
-        ' again.
+        ' again. The buffer goes back to the 45 bytes that RECORD = False leaves for SetSPEED.
         typAQT.bolREC = False
         '＊データのヘッダーに要素を追加
         lngBUF = typAQT.bytREC.Length - 8
@@ -1081,7 +1082,7 @@ Friend Class clsSAQT
         Call バイナリ書込(strPTH, typAQT.bytREC, 0)    '指定パス上にデータを作成し書き込む
 
         bytBUF = Nothing
-        typAQT.bytREC = Nothing
+        ReDim typAQT.bytREC(enmWAV.DAT_POS)
 
     End Sub
 

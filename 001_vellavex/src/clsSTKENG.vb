@@ -117,6 +117,7 @@ Friend Class clsSTKENG
 			obj読込.Close()
 			strWORD = Nothing
 		Catch E As Exception
+			If Not obj読込 Is Nothing Then obj読込.Close()
 			メッセージ(E.Message & vbCrLf & "英語ファイルの以下の行でエラーが発生しました。" & vbCrLf & vbCrLf & strBUF)
 		End Try
 	End Sub

@@ -149,6 +149,7 @@ Partial Friend Class clsSTKINT
 		
 		Dim lngPOS As Integer
 		Dim lngNEW As Integer
+		Dim strREST As String
 		
 		アクセント部分置換 = ""
 		lngPOS = 0
@@ -159,11 +160,12 @@ Partial Friend Class clsSTKINT
 		lngNEW = Len(strNEW)
 		Do 
 			' Each hit removes lngLEN characters, which may differ from Len(strOLD). The search
-			' resumes lngNEW characters past the hit.
+			' resumes at the rest that follows strNEW and the "/" that アクセント区切 may put around it.
 			lngPOS = InStr(lngPOS, アクセント部分置換, strOLD)
 			If lngPOS = 0 Then Exit Do
-			アクセント部分置換 = アクセント区切(Mid(アクセント部分置換, 1, lngPOS - 1), strNEW, Mid(アクセント部分置換, lngPOS + lngLEN))
-			lngPOS = lngPOS + lngNEW
+			strREST = Mid(アクセント部分置換, lngPOS + lngLEN)
+			アクセント部分置換 = アクセント区切(Mid(アクセント部分置換, 1, lngPOS - 1), strNEW, strREST)
+			lngPOS = Len(アクセント部分置換) - Len(strREST) + 1
 		Loop 
 	End Function
 	
@@ -224,15 +226,17 @@ Partial Friend Class clsSTKINT
 				' Each line holds number, part of speech, original text, new text and place,
 				' separated by single spaces; number and place go through Val.
 				strWORD = VB.Split(strBUF, " ")
+				' The place goes first, so a short line stops before any list takes it.
+				col場所.Add(VB.Val(strWORD(4)))
 				col番号.Add(VB.Val(strWORD(0)))
 				col品詞.Add(strWORD(1))
 				col原文.Add(strWORD(2))
 				col改文.Add(strWORD(3))
-				col場所.Add(VB.Val(strWORD(4)))
 			End While
 			obj読込.Close()
 			strWORD = Nothing
 		Catch E As Exception
+			If Not obj読込 Is Nothing Then obj読込.Close()
 			メッセージ(E.Message & vbCrLf & "発音ファイルの以下の行でエラーが発生しました。" & vbCrLf & vbCrLf & strBUF)
 		End Try
 	End Sub

@@ -67,12 +67,14 @@ Friend Class clsSTKJ2E
 				strBUF = obj読込.ReadLine
 				' Each line holds Japanese text and English letters, separated by a single space.
 				strWORD = VB.Split(strBUF, " ")
-				col単語.Add(strWORD(0))
+				' The letters go first, so a line without a space stops before either list takes it.
 				col英字.Add(strWORD(1))
+				col単語.Add(strWORD(0))
 			End While
 			obj読込.Close()
 			strWORD = Nothing
 		Catch E As Exception
+			If Not obj読込 Is Nothing Then obj読込.Close()
 			メッセージ(E.Message & vbCrLf & "日英ファイルの以下の行でエラーが発生しました。" & vbCrLf & vbCrLf & strBUF)
 		End Try
 	End Sub

@@ -444,19 +444,21 @@ Friend Class clsSTKREV
             While (sr.Peek() <> -1)
                 strLINE = sr.ReadLine()
                 ' The added space lets a 3-field line work: "a b c" becomes 4 fields, with base(3)
-                ' = "". A line with fewer fields makes base(2) out of range, and the Catch reports
-                ' that line. Loading stops there, and entries read so far are kept.
+                ' = "". A line with fewer fields makes base(3) out of range before any list takes
+                ' it, and the Catch reports that line. Loading stops there, and entries read so far
+                ' are kept.
                 base = Split(strLINE & " ", " ")
                 ' The four lists are parallel by index. IndexOf on col番号 returns the first of any
                 ' duplicate keys.
+                col発音.Add(base(3))
                 col番号.Add(base(0))
                 col読み.Add(base(1))
                 col品詞.Add(base(2))
-                col発音.Add(base(3))
             End While
             sr.Close()
             base = Nothing
         Catch ex As System.Exception
+            If Not sr Is Nothing Then sr.Close()
             メッセージ(ex.Message & vbCrLf & "辞書ファイルの以下の行でエラーが発生しました。" & vbCrLf & vbCrLf & strLINE)
         End Try
     End Sub

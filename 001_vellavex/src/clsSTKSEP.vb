@@ -161,6 +161,8 @@ Friend Class clsSTKSEP
                     Case Else
                         strWS(1) = strWS(0)
                 End Select
+                ' The repeated character takes the type of the one it repeats, so it joins its word.
+                lng文字(1) = lng文字(0)
             Else
                 '種類の結合
                 Me.種類結合(lng文字, strWS)
@@ -253,7 +255,7 @@ Friend Class clsSTKSEP
                 種類判定 = enm種類.外国
             Case 正規確認(str文字, "[0-9０-９]", RegexOptions.None)
                 種類判定 = enm種類.数字
-            Case 正規確認(str文字, "[A-zＡ-ｚ]", RegexOptions.None)
+            Case 正規確認(str文字, "[A-Za-zＡ-Ｚａ-ｚ]", RegexOptions.None)
                 種類判定 = enm種類.英字
             Case 正規確認(str文字, "[ぁ-ん]", RegexOptions.None)
                 種類判定 = enm種類.平仮名
@@ -438,6 +440,7 @@ Friend Class clsSTKSEP
             st.Close()
             Erase strLine
         Catch ex As Exception
+            If Not st Is Nothing Then st.Close()
             メッセージ(ex.Message & vbNewLine & "結合ファイルの以下の行でエラーが発生しました。" & vbNewLine & vbNewLine & strText)
         End Try
     End Sub
@@ -464,6 +467,7 @@ Friend Class clsSTKSEP
             st.Close()
             Erase strLine
         Catch ex As Exception
+            If Not st Is Nothing Then st.Close()
             メッセージ(ex.Message & vbNewLine & "特殊文字ファイルの以下の行でエラーが発生しました。" & vbNewLine & vbNewLine & strText)
         End Try
     End Sub

@@ -82,6 +82,8 @@ Public MustInherit Class clsSpVoice
         Set(ByVal objKEY As Object)
             If Not colOUT.Contains(objKEY) Then Throw New ArgumentException("Not an output of this engine.")
             objOUT = objKEY
+            ' As in SAPI, the device takes the place of the AudioOutputStream.
+            objSTM = Nothing
         End Set
     End Property
 
