@@ -83,6 +83,8 @@ Public Class ProgramTests
         Assert.Contains("chkHIRA" & vbTab & "True" & vbCrLf, strSET)
         Assert.DoesNotContain("dgv声", strSET)
         Assert.DoesNotContain("lblW行", strSET)
+        File.WriteAllText(strFLE, "SofTalk" & vbTab & "1" & vbCrLf & "1" & vbTab & "A" & vbTab & "B" & vbCrLf, Encoding.GetEncoding("Shift_JIS"))
+        Assert.Equal("lst単語" & vbTab & "A" & vbTab & "B" & vbTab & "False" & vbCrLf, New clsVERUP().VER_CHK(8, strFLE))
     End Sub
 
     <Fact>
@@ -208,10 +210,14 @@ Public Class ProgramTests
                                    frm.lst単語.SelectedIndex = 0
                                    frm.btn削除.PerformClick()
                                    colRET.Add(String.Join(",", frm.lst単語.Items.Cast(Of String)()))
+                                   frm.WORD = "しい,C++"
+                                   frm.WORD = "しいぷらす,C++"
+                                   colRET.Add(String.Join(",", frm.lst単語.Items.Cast(Of String)()))
+                                   frm.lst単語.Items.Clear()
                                    frm.btn閉じる.PerformClick()
                                    Return colRET
                                End Function)
-        Assert.Equal({"てすと" & vbTab & "TEST" & vbTab & "False", "てすとに" & vbTab & "TEST" & vbTab & "False", ""}, colLST)
+        Assert.Equal({"てすと" & vbTab & "TEST" & vbTab & "False", "てすとに" & vbTab & "TEST" & vbTab & "False", "", "しいぷらす" & vbTab & "C++" & vbTab & vbTab}, colLST)
     End Sub
 
     <Fact>

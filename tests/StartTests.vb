@@ -56,3 +56,33 @@ Public Class HiddenStartTests
         Assert.Equal(intROW, intMENU)
     End Sub
 End Class
+
+''' <summary>The main form on a thread of its own, closed while it reads aloud.</summary>
+Public Class CloseWhileReadingTests
+    <Fact>
+    Public Sub 読み上げ中に閉じると次の行の前に止まる()
+        Dim exERR As Exception = Nothing
+        Dim evtEND As New Threading.ManualResetEvent(False)
+        ' Mono's Application.Run does not return once its form was closed inside DoEvents, so the
+        ' thread is a background one and the test waits for the reading to end instead.
+        Dim thrUI As New Threading.Thread(Sub()
+                                              Dim frmMAI = Global.SofTalkW.My.MyProject.Forms.frmメイン
+                                              AddHandler frmMAI.Shown, Sub()
+                                                                           Global.SofTalkW.My.MyProject.Forms.frm設定.WRITE = False
+                                                                           frmMAI.txt内容.Text = "あ" & vbCrLf & "い"
+                                                                           frmMAI.BeginInvoke(Sub() frmMAI.Close())
+                                                                           Try
+                                                                               frmMAI.chk再生.Checked = True
+                                                                           Catch ex As Exception
+                                                                               exERR = ex
+                                                                           End Try
+                                                                           evtEND.Set()
+                                                                       End Sub
+                                              Application.Run(frmMAI)
+                                          End Sub) With {.IsBackground = True}
+        thrUI.SetApartmentState(Threading.ApartmentState.STA)
+        thrUI.Start()
+        Assert.True(evtEND.WaitOne(120000), "the reading did not end")
+        Assert.Null(exERR)
+    End Sub
+End Class

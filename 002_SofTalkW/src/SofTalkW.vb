@@ -216,6 +216,8 @@ Public Class clsVERUP
         If LCase(Mid(strBUF, 1, (lngPOS2 - 1))) <> LCase(str名前) Then
             VER_UP(lngVER, "0")
         End If
+        ' VER_UP may have rewritten the header, so the tab is looked up again.
+        lngPOS2 = InStr(strBUF, vbTab)
 
         lngPOS = InStr(strBUF, vbNewLine)
         str設定VER = Mid(strBUF, lngPOS2, (lngPOS - lngPOS2))

@@ -22,7 +22,7 @@ Public Class frm設定
             For Col = 0 To lst単語.Items.Count - 1
                 ' An existing entry whose second field equals the new word is replaced. The word
                 ' may be the last field or be followed by a tab. Only the first match is removed.
-                If 正規確認(lst単語.Items.Item(Col), vbTab & strBEFOR(1) & "$", RegexOptions.None) OrElse 正規確認(lst単語.Items.Item(Col), vbTab & strBEFOR(1) & vbTab, RegexOptions.None) Then
+                If 正規確認(lst単語.Items.Item(Col), vbTab & Regex.Escape(strBEFOR(1)) & "$", RegexOptions.None) OrElse 正規確認(lst単語.Items.Item(Col), vbTab & Regex.Escape(strBEFOR(1)) & vbTab, RegexOptions.None) Then
                     lst単語.Items.RemoveAt(Col)
                     Exit For
                 End If

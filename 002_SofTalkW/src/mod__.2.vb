@@ -58,7 +58,7 @@ Module mod読上
         Select Case True
             Case 正規確認(str文, "\p{IsCJKUnifiedIdeographs}")
                 Return True
-            Case 正規確認(str文, "[Α-я0-9０-９A-zＡ-ｚぁ-んｦ-ﾟァ-ヴヵヶ]")
+            Case 正規確認(str文, "[Α-я0-9０-９A-Za-zＡ-Ｚａ-ｚぁ-んｦ-ﾟァ-ヴヵヶ]")
                 Return True
             Case Else
                 Return False

@@ -91,23 +91,24 @@ Module mod標準
     Public Sub 指定表示(ByVal frmWRK As Form, ByVal intX As Integer, ByVal intY As Integer)
         ' Passing -1 centres the form on the virtual screen along that axis.
         If intX = -1 Then
-            intX = CInt((SystemInformation.VirtualScreen.Width - frmWRK.Width) / 2)
+            intX = SystemInformation.VirtualScreen.Left + CInt((SystemInformation.VirtualScreen.Width - frmWRK.Width) / 2)
         End If
         If intY = -1 Then
-            intY = CInt((SystemInformation.VirtualScreen.Height - frmWRK.Height) / 2)
+            intY = SystemInformation.VirtualScreen.Top + CInt((SystemInformation.VirtualScreen.Height - frmWRK.Height) / 2)
         End If
 
-        ' The form is clamped to the right and bottom edges first and to 0 afterwards. A form
-        ' larger than the virtual screen therefore ends up pinned at 0, 0.
-        If intX + frmWRK.Width > SystemInformation.VirtualScreen.Width Then
-            intX = SystemInformation.VirtualScreen.Width - frmWRK.Width
+        ' The form is clamped to the right and bottom edges first and to the left and top edges
+        ' afterwards. A form larger than the virtual screen therefore ends up pinned at its top
+        ' left corner.
+        If intX + frmWRK.Width > SystemInformation.VirtualScreen.Right Then
+            intX = SystemInformation.VirtualScreen.Right - frmWRK.Width
         End If
-        If intY + frmWRK.Height > SystemInformation.VirtualScreen.Height Then
-            intY = SystemInformation.VirtualScreen.Height - frmWRK.Height
+        If intY + frmWRK.Height > SystemInformation.VirtualScreen.Bottom Then
+            intY = SystemInformation.VirtualScreen.Bottom - frmWRK.Height
         End If
 
-        If intX < 0 Then intX = 0
-        If intY < 0 Then intY = 0
+        If intX < SystemInformation.VirtualScreen.Left Then intX = SystemInformation.VirtualScreen.Left
+        If intY < SystemInformation.VirtualScreen.Top Then intY = SystemInformation.VirtualScreen.Top
 
         frmWRK.Location = New Point(intX, intY)
     End Sub
@@ -438,6 +439,7 @@ Module mod標準
 
             Return True
         Catch ex As Exception
+            If Not strSHF Is Nothing Then strSHF.Close()
             Return False
         End Try
 
@@ -460,6 +462,8 @@ Module mod標準
 
             Return True
         Catch ex As Exception
+            ' Close may fail again on what is left unwritten, but it releases the file.
+            Try : strSHF.Close() : Catch : End Try
             Return False
         End Try
     End Function
@@ -477,6 +481,7 @@ Module mod標準
 
             Return True
         Catch ex As Exception
+            If Not strSHT Is Nothing Then strSHT.Close()
             Return False
         End Try
     End Function
@@ -491,6 +496,8 @@ Module mod標準
 
             Return True
         Catch ex As Exception
+            ' Close may fail again on what is left unwritten, but it releases the file.
+            Try : strSHT.Close() : Catch : End Try
             Return False
         End Try
     End Function

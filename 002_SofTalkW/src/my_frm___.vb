@@ -313,6 +313,7 @@ Public Class frmメイン
             ' 再生 runs on the UI thread inside the chk再生 handler, so DoEvents is what lets buttons,
             ' hotkeys, the timer and FormClosing run between lines.
             My.Application.DoEvents()
+            If bol終了 Then Exit Sub
             '置換
             置換実行(str文章(i), frm設定.chkWW.Checked, frm設定.lst正規, frm設定.lst単語)
             objMAIN.ADD_MARK = frm設定.chk句読点.Checked
