@@ -1062,7 +1062,7 @@ Friend Class clsSAQT
         If strPTH = "" Then Exit Sub
 
         ' Saving ends the recording and drops its buffer, so a new recording needs RECORD = True
-        ' again. The buffer goes back to the 45 bytes that RECORD = False leaves for SetSPEED.
+        ' again. RECORD = False at the end leaves the 45-byte buffer that SetSPEED writes into.
         typAQT.bolREC = False
         '＊データのヘッダーに要素を追加
         lngBUF = typAQT.bytREC.Length - 8
@@ -1082,7 +1082,7 @@ Friend Class clsSAQT
         Call バイナリ書込(strPTH, typAQT.bytREC, 0)    '指定パス上にデータを作成し書き込む
 
         bytBUF = Nothing
-        ReDim typAQT.bytREC(enmWAV.DAT_POS)
+        RECORD = False
 
     End Sub
 

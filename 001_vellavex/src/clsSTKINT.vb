@@ -148,16 +148,13 @@ Partial Friend Class clsSTKINT
 	Private Function アクセント部分置換(ByVal strWRD As String, ByVal strOLD As String, ByVal strNEW As String, ByVal lngLEN As Long) As String
 		
 		Dim lngPOS As Integer
-		Dim lngNEW As Integer
 		Dim strREST As String
 		
 		アクセント部分置換 = ""
 		lngPOS = 0
-		lngNEW = 0
 		If strOLD = strNEW Then アクセント部分置換 = strWRD : Exit Function
 		lngPOS = 1
 		アクセント部分置換 = strWRD
-		lngNEW = Len(strNEW)
 		Do 
 			' Each hit removes lngLEN characters, which may differ from Len(strOLD). The search
 			' resumes at the rest that follows strNEW and the "/" that アクセント区切 may put around it.

@@ -81,8 +81,9 @@ Class clsSTKWAV
         intCNT = waveOutGetNumDevs()
         colDEVI.Clear()
         For intIDX = 0 To intCNT - 1
-            ' A return of 0 means success. Names are appended to colDEVI, emptied above. DEVICE uses a name's position in this list as the device number, so the list
-            ' must be filled before DEVICE is set for AQT or AQT2.
+            ' A return of 0 means success. Names are appended to colDEVI, emptied above. DEVICE
+            ' uses a name's position in this list as the device number, so the list must be
+            ' filled before DEVICE is set for AQT or AQT2.
             If waveOutGetDevCaps(intIDX, stcCAP, SizeOf(stcCAP)) = 0 Then colDEVI.Add(stcCAP.szPname)
         Next intIDX
         Return colDEVI
