@@ -52,7 +52,7 @@ Public Class CONTROL
             intROW = value
 			With dgvVIC.Rows(intROW)
 				.Selected = True
-				.Cells(0).Selected = True
+				.Cells(enmDGV.CHEK).Selected = True
 			End With
 		End Set
     End Property
@@ -371,8 +371,8 @@ Public Class CONTROL
     Private Sub CHOISE_VOICE(ByVal intOLD As Integer, ByVal intNEW As Integer)
         'ラジオボタンイメージの変更
         If intOLD < 0 Or intNEW < 0 Then Exit Sub
-        dgvVIC.Rows(intNEW).Cells(0).Value = imgRDO(1)
+        dgvVIC.Rows(intNEW).Cells(enmDGV.CHEK).Value = imgRDO(1)
         If intOLD = intNEW Then Exit Sub
-        dgvVIC.Rows(intOLD).Cells(0).Value = imgRDO(0)
+        dgvVIC.Rows(intOLD).Cells(enmDGV.CHEK).Value = imgRDO(0)
     End Sub
 End Class

@@ -11,12 +11,12 @@ Friend Class clsSTKJ2E
 		Dim lngIDX As Integer
 		Dim lng文字数 As Integer
 		Dim str単語 As String
-		Dim str療読 As String
+		Dim str和読 As String
 		Dim str英読 As String
 		
 		J2EConv = ""
 		str単語 = strWRD
-		str療読 = ""
+		str和読 = ""
 		str英読 = ""
 		Do 
 			' Tries the longest prefix first, at most 5 characters; Left returns the whole
@@ -25,8 +25,8 @@ Friend Class clsSTKJ2E
 			If lng文字数 > 5 Then lng文字数 = 5
 			lngIDX = lng文字数
 			Do While lngIDX >= 1
-				str療読 = VB.Left(str単語, lngIDX)
-				str英読 = 読み取得(str療読)
+				str和読 = VB.Left(str単語, lngIDX)
+				str英読 = 読み取得(str和読)
 				If str英読 <> "" Then Exit Do
 				lngIDX = lngIDX - 1
 			Loop 

@@ -135,7 +135,7 @@ Friend Class clsSTKREV
         Dim str変換 As String = ""  '変換する文字列
         Dim str変換Z As String = ""  '変換した読み
         Dim str比較() As String = {"", ""}      '変換する文字列ＩＤの前後の文字比較用
-        Dim YUNHO(1) As Boolean '前や後ろに記号があった場合の判定に使用する
+        Dim bol接頭(1) As Boolean '前や後ろに記号があった場合の判定に使用する
         Dim HIT(1) As Boolean   '前や後ろに動詞があり判定できなかった場合の判定に使用する
 
         Me.str読み = ""
@@ -147,9 +147,9 @@ Friend Class clsSTKREV
         lngLEN_K = Len(Me.str仮名)
         lngLEN_ID = Len(Me.str元字)
         '名詞等の前に記号(外国語)が存在する場合の処理に使用
-        YUNHO(0) = Len(Me.str元字) > 1
+        bol接頭(0) = Len(Me.str元字) > 1
 
-        YUNHO(1) = Len(str変換) = 1
+        bol接頭(1) = Len(str変換) = 1
         str比較(1) = Me.str直前
 
         Do
@@ -165,7 +165,7 @@ Friend Class clsSTKREV
                         ' 1-character match in a later segment when 元字 is longer.
                         HIT(0) = lngHIT = 1 And lngLEN_ID = 1
                         HIT(1) = lngHIT = 1 And lngLEN_ID > 1 And lngPT > 1
-                        YUNHO(0) = YUNHO(0) And lngHIT = 1
+                        bol接頭(0) = bol接頭(0) And lngHIT = 1
                         ' Sets str比較(0) only when the character after the match lies in the 仮名
                         ' part. Example: "行った" with 1 kanji and a 1-character match gives 1 + 1 >
                         ' 3 - 2, so str比較(0) = "っ".
@@ -175,9 +175,9 @@ Friend Class clsSTKREV
                             str比較(0) = ""
                         End If
 
-                        str変換Z = str変換Z & Me.読み判定(lngIDX, str比較, YUNHO, HIT)
-                        ' YUNHO(0) can be true only for the first match.
-                        YUNHO(0) = False
+                        str変換Z = str変換Z & Me.読み判定(lngIDX, str比較, bol接頭, HIT)
+                        ' bol接頭(0) can be true only for the first match.
+                        bol接頭(0) = False
                         Exit Do
                     Case lngHIT = 1
                         str変換Z = str変換Z & Left(str変換, 1)
@@ -208,7 +208,7 @@ Friend Class clsSTKREV
 
     Private Function 読み判定(ByVal lngPOS As Long, ByVal str比較() As String, ByVal bol接頭() As Boolean, ByVal bol接尾() As Boolean) As String
 
-        Dim htnsOO As Boolean = False       '動詞に使用される接尾辞AｏｒＢの判定フラグ
+        Dim bol一致 As Boolean = False       '動詞に使用される接尾辞AｏｒＢの判定フラグ
 
         Dim lngPT As Long = 0          '個数
         Dim lngTYP() As enmPT        '種類
@@ -229,18 +229,18 @@ Friend Class clsSTKREV
         ' reading.
         If InStr(col読み(lngPOS), ",") = 0 Then Return 判定結果(0, str読み, lngTYP, lngPOS, str品詞)
 
-        htnsOO = False
+        bol一致 = False
         ' Passes only when 品詞 was set to -1, a value outside enmPT. Otherwise it holds the part of
         ' speech chosen for the previous segment.
         If bol接尾(0) And Me.lng品詞 = CType(-1, enmPT) And (Me.lng種類(0) = clsSTKSEP.enm種類.数字 Or Me.lng種類(0) = clsSTKSEP.enm種類.片仮名 Or Me.lng種類(0) = clsSTKSEP.enm種類.英字) Then
             For lngPT = 0 To UBound(str品詞)
                 Select Case lngTYP(lngPT)
                     Case enmPT.接尾語_名詞
-                        htnsOO = True
+                        bol一致 = True
                     Case enmPT.数詞
-                        htnsOO = (Me.lng種類(0) = clsSTKSEP.enm種類.数字)
+                        bol一致 = (Me.lng種類(0) = clsSTKSEP.enm種類.数字)
                 End Select
-                If htnsOO Then Return 判定結果(lngPT, str読み, lngTYP, lngPOS, str品詞)
+                If bol一致 Then Return 判定結果(lngPT, str読み, lngTYP, lngPOS, str品詞)
             Next
         End If
 
@@ -319,15 +319,15 @@ Friend Class clsSTKREV
             If lngPT <= UBound(str品詞) Then Return 判定結果(lngPT, str読み, lngTYP, lngPOS, str品詞)
         End If
 
-        htnsOO = False
+        bol一致 = False
         For lngPT = 0 To UBound(str品詞)
             Select Case Me.lng品詞
                 Case enmPT.地名, enmPT.人名_地名
-                    htnsOO = (lngTYP(lngPT) = enmPT.地名 Or lngTYP(lngPT) = enmPT.人名_地名)
+                    bol一致 = (lngTYP(lngPT) = enmPT.地名 Or lngTYP(lngPT) = enmPT.人名_地名)
                 Case Else
 
             End Select
-            If htnsOO Then Return 判定結果(lngPT, str読み, lngTYP, lngPOS, str品詞)
+            If bol一致 Then Return 判定結果(lngPT, str読み, lngTYP, lngPOS, str品詞)
         Next
 
         If bol接尾(1) Then

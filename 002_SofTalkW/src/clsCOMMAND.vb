@@ -106,16 +106,16 @@ Public Class clsCOMMAND
             For lngNO = 0 To .Rows.Count - 1
                 dgrItem = .Rows(lngNO)
 
-                ' Rows are grouped by the code in column 7, opening a new library whenever it
+                ' Rows are grouped by the code in LIDX, opening a new library whenever it
                 ' changes, so unsorted rows repeat a library. -1 means none open yet.
-                If dgrItem.Cells(7).Value <> TMPCODE Then
+                If dgrItem.Cells(vellavex.enmDGV.LIDX).Value <> TMPCODE Then
                     If TMPCODE <> -1 Then
                         strText += "</library>" & vbCrLf
                     End If
-                    TMPCODE = CInt(dgrItem.Cells(7).Value)
-                    strText = strText & "<library opt=""/T:" & CStr(TMPCODE) & """ name=""" & dgrItem.Cells(6).Value & """>" & vbCrLf
+                    TMPCODE = CInt(dgrItem.Cells(vellavex.enmDGV.LIDX).Value)
+                    strText = strText & "<library opt=""/T:" & CStr(TMPCODE) & """ name=""" & dgrItem.Cells(vellavex.enmDGV.LIBR).Value & """>" & vbCrLf
                 End If
-                strText = strText & "<voice opt=""/U:" & dgrItem.Cells(2).Value & """>" & dgrItem.Cells(1).Value & "</voice>" & vbCrLf
+                strText = strText & "<voice opt=""/U:" & dgrItem.Cells(vellavex.enmDGV.NIDX).Value & """>" & dgrItem.Cells(vellavex.enmDGV.NAME).Value & "</voice>" & vbCrLf
 
                 dgrItem = Nothing
             Next
@@ -136,52 +136,52 @@ Public Class clsCOMMAND
         Dim Pointer As Integer
         Dim strCMD As String
 
-        strCMD = "" : Dim strSeirei As String = ""
+        strCMD = "" : Dim strSUF As String = ""
 
         If colCMD.Count = 0 Then Return False
 
         ' Pass 0 checks the queue head for plain commands; pass 1 checks the tail for the "_now"
         ' form, letting it jump the queue.
         For Loop1 As Integer = 0 To 1
-            If Loop1 = 0 Then Pointer = 0 Else Pointer = colCMD.Count - 1 : strSeirei = "_now"
+            If Loop1 = 0 Then Pointer = 0 Else Pointer = colCMD.Count - 1 : strSUF = "_now"
             strCMD = CStr(colCMD(Pointer))
             strCMD = Trim(LCase(strCMD))
 
             Select Case strCMD
-                Case "/play" & strSeirei
+                Case "/play" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk再生.Checked = True
                     Return True
-                Case "/stop" & strSeirei
+                Case "/stop" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk中止.Checked = True
                     Return True
-                Case "/pause" & strSeirei
+                Case "/pause" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk停止.Checked = True
                     Return True
-                Case "/resume" & strSeirei
+                Case "/resume" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk停止.Checked = False
                     Return True
-                Case "/next" & strSeirei
+                Case "/next" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk次行.Checked = True
                     Return True
-                Case "/previous" & strSeirei
+                Case "/previous" & strSUF
                     colCMD.RemoveAt(Pointer)
                     frmメイン.chk前行.Checked = True
                     Return True
-                Case "/clear" & strSeirei
+                Case "/clear" & strSUF
                     colCMD.Clear()
                     Return True
-                Case "/close" & strSeirei, "/close2" & strSeirei
+                Case "/close" & strSUF, "/close2" & strSUF
                     ' On the head pass a close waits while playback runs; the "_now" form closes
                     ' at once.
                     If Not frmメイン.chk再生.Checked Or Loop1 = 1 Then
                         colCMD.RemoveAt(Pointer)
                         frmメイン.timCMD.Enabled = False
-                        frm設定.WRITE = (strCMD = "/close" & strSeirei)
+                        frm設定.WRITE = (strCMD = "/close" & strSUF)
                         frmメイン.Close()
                         Return True
                     End If

@@ -47,22 +47,22 @@ Public Class clsHOTKEY
     End Sub
 
     Function WndProc(ByRef m As Message) As Integer
-        Dim davID As Integer, strRet As Integer
+        Dim intIDX As Integer, intRET As Integer
 
         If (m.Msg <> WM_HOTKEY) Then
             Return -1
         End If
 
         m.Msg = 0
-        For davID = 0 To colID.Count - 1
-            If m.WParam.ToInt32 = colID(davID) Then
+        For intIDX = 0 To colID.Count - 1
+            If m.WParam.ToInt32 = colID(intIDX) Then
                 ' Returns the zero-based order in which the key was registered; non-hotkey
                 ' messages give -1.
-                Return davID
+                Return intIDX
             End If
         Next
 
-        Return strRet
+        Return intRET
     End Function
 
 End Class

@@ -49,9 +49,9 @@ Public Class frm設定
         End Get
         Set(value As Integer)
             Select Case value
-                ' Values of 7 or less store 7 and pass the value on as the grid row through lblW行.
-                Case Is <= 7
-                    int種類 = 7
+                ' Values up to AQT store AQT and pass the value on as the grid row through lblW行.
+                Case Is <= enmLIB.AQT
+                    int種類 = enmLIB.AQT
                     lblW行.Text = value
                 Case Else
                     int種類 = value
@@ -61,15 +61,15 @@ Public Class frm設定
 
     Public Property VOICE_INDEX() As Integer
         Get
-            Return objCNT.DGridView.Rows(objCNT.ROWINDEX).Cells(7).Value
+            Return objCNT.DGridView.Rows(objCNT.ROWINDEX).Cells(enmDGV.LIDX).Value
         End Get
         Set(value As Integer)
-            ' Selects the first row whose column 7 matches the current VOICE and whose column 2
+            ' Selects the first row whose LIDX matches the current VOICE and whose NIDX
             ' matches value, so set VOICE first. If no row matches, the selection is unchanged.
             Dim I As Integer
             For I = 0 To objCNT.DGridView.Rows.Count - 1
-                If objCNT.DGridView.Rows(I).Cells(7).Value = int種類 Then
-                    If objCNT.DGridView.Rows(I).Cells(2).Value = value Then
+                If objCNT.DGridView.Rows(I).Cells(enmDGV.LIDX).Value = int種類 Then
+                    If objCNT.DGridView.Rows(I).Cells(enmDGV.NIDX).Value = value Then
                         lblW行.Text = I
                         Exit For
                     End If
@@ -81,10 +81,10 @@ Public Class frm設定
     Public WriteOnly Property VOICE_CHECK() As Integer
         Set(value As Integer)
             With objCNT.DGridView.Rows(objCNT.ROWINDEX)
-                ' Bit 2 sets column 3 and bit 1 sets column 4. For example, 3 sets both and 2 sets
-                ' only column 3.
-                .Cells(3).Value = (value >= 2)
-                .Cells(4).Value = (value = 1 Or value = 3)
+                ' Bit 2 sets HIRA and bit 1 sets MIMI. For example, 3 sets both and 2 sets
+                ' only HIRA.
+                .Cells(enmDGV.HIRA).Value = (value >= 2)
+                .Cells(enmDGV.MIMI).Value = (value = 1 Or value = 3)
             End With
         End Set
     End Property

@@ -320,11 +320,11 @@ Public Class frmメイン
             ' Voice settings are read again for every line, so a change in the settings form
             ' applies from the next line.
             With frm設定.CNT.DGridView.Rows(frm設定.CNT.ROWINDEX)
-                objMAIN.VOICE = CInt(.Cells(7).Value)
-                objMAIN.VOICE_INDEX = CInt(.Cells(2).Value)
-                objMAIN.CONV = CBool(.Cells(3).Value)
-                objMAIN.INT = CBool(.Cells(4).Value)
-                objMAIN.DEVICE = CStr(.Cells(5).Value)
+                objMAIN.VOICE = CInt(.Cells(enmDGV.LIDX).Value)
+                objMAIN.VOICE_INDEX = CInt(.Cells(enmDGV.NIDX).Value)
+                objMAIN.CONV = CBool(.Cells(enmDGV.HIRA).Value)
+                objMAIN.INT = CBool(.Cells(enmDGV.MIMI).Value)
+                objMAIN.DEVICE = CStr(.Cells(enmDGV.DEVI).Value)
             End With
             objMAIN.OutputFormat = CInt(frm設定.CNT.CMBBox.SelectedIndex)
             '実行
@@ -518,7 +518,7 @@ Public Class frmメイン
         For i As Integer = 0 To FIN
             tsmVIC(i) = New ToolStripMenuItem
             tsmVIC(i).Checked = (i = frm設定.objCNT.ROWINDEX)
-            tsmVIC(i).Text = CStr(frm設定.objCNT.DGridView.Rows(i).Cells(1).Value)
+            tsmVIC(i).Text = CStr(frm設定.objCNT.DGridView.Rows(i).Cells(enmDGV.NAME).Value)
             tsmVIC(i).Tag = i
             Me.tsm声.DropDownItems.Add(tsmVIC(i))
             AddHandler tsmVIC(i).Click, AddressOf VOICE_CLICK
