@@ -47,7 +47,7 @@ Public Class clsHOTKEY
     End Sub
 
     Function WndProc(ByRef m As Message) As Integer
-        Dim intIDX As Integer, intRET As Integer
+        Dim intIDX As Integer
 
         If (m.Msg <> WM_HOTKEY) Then
             Return -1
@@ -62,7 +62,7 @@ Public Class clsHOTKEY
             End If
         Next
 
-        Return intRET
+        Return 0
     End Function
 
 End Class

@@ -326,7 +326,7 @@ Public Class frmメイン
                 objMAIN.INT = CBool(.Cells(enmDGV.MIMI).Value)
                 objMAIN.DEVICE = CStr(.Cells(enmDGV.DEVI).Value)
             End With
-            objMAIN.OutputFormat = CInt(frm設定.CNT.CMBBox.SelectedIndex)
+            objMAIN.OutputFormat = frm設定.CNT.CMBBox.SelectedIndex
             '実行
             objMAIN.TAG = True
             lngERR = objMAIN.Speech(str文章(i))

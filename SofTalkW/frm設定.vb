@@ -380,7 +380,7 @@ Public Class frm設定
         End If
     End Sub
 
-    Private Sub scr長文_ValueChanged(sender As Object, e As System.EventArgs) Handles scr制限.ValueChanged
+    Private Sub scr制限_ValueChanged(sender As Object, e As System.EventArgs) Handles scr制限.ValueChanged
         ' The scroll bar runs 10 to 909 and is inverted for display, so pressing up raises the
         ' limit. For example, the default Value 610 shows 300. With the default LargeChange of 10
         ' the user can reach Values 10 to 900, which show as 900 down to 10.
@@ -391,8 +391,6 @@ Public Class frm設定
         Dim result As Boolean
         Dim fbd As FolderBrowserDialog = New FolderBrowserDialog
         Dim ctrl As Label
-        Dim FLE As String = ""
-        Dim FLL As String = ""
         Dim CHK As String = ""
 
         If sender.Name = "" Then Exit Sub
@@ -408,7 +406,6 @@ Public Class frm設定
 
         ' Cancelling the dialog leaves the folder label unchanged.
         If fbd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            FLE = fbd.SelectedPath
             result = True
         End If
         fbd.Dispose()

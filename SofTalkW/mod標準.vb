@@ -135,7 +135,7 @@ Module mod標準
 			If lngRTN = 1 Then strFLE = strDIR1 Else strFLE = strDIR2
 			Dim strLIN As String
 			For Each strLIN In Directory.GetFiles(strFLE, strTYP)
-				colTMP.Add(CStr(strLIN))
+				colTMP.Add(strLIN)
 			Next
 		Next
 
@@ -283,7 +283,7 @@ Module mod標準
             Case colWRK Is Nothing, intIDX < 0, colWRK.Count <= intIDX
                 Return 0
             Case Else
-                Return CLng(colWRK(CInt(intIDX)))
+                Return CLng(colWRK(intIDX))
         End Select
     End Function
     ''' <summary>
@@ -305,7 +305,7 @@ Module mod標準
             Case colWRK Is Nothing, intIDX < 0, colWRK.Count <= intIDX
                 Return ""
             Case Else
-                Return CStr(colWRK(CInt(intIDX)))
+                Return CStr(colWRK(intIDX))
         End Select
     End Function
     Public Sub SET文字(ByRef colWRK As ArrayList, ByVal intIDX As Integer, ByVal strVAL As String)

@@ -549,11 +549,11 @@ Friend Class clsSAQT
         typAQT.bytREC(&H1F) = &H2  'スピード
         POS_NEW = enmWAV.DAT_POS
 
-        For intLOP = 0 To 43
+        For intLOP = 0 To enmWAV.DAT_POS - 1
             bytBUF(intLOP) = bytWAV(intLOP)
         Next
 
-        For intLOP = 44 To UBound(bytWAV) Step 2
+        For intLOP = enmWAV.DAT_POS To UBound(bytWAV) Step 2
 
             bytBUF(POS_NEW + 0) = bytWAV(intLOP)
             bytBUF(POS_NEW + 1) = bytWAV(intLOP + 1)

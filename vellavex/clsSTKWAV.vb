@@ -44,7 +44,7 @@ Class clsSTKWAV
     Private colDEVI As New ArrayList    '出力デバイス選択肢
 
     Public Sub New()
-        intVOL = 50
+        intVOL = clsSAQT.enmWAV.DEF_VOLUME
         shtSPD = 100
 
         ' Each pair shares a class; SPEECH is what tells the two instances apart.
